@@ -68,7 +68,6 @@ Public Class SelectTable
 
                 If sFieldName = "sys_updated_on" Then
                     lstFields.SetItemChecked(iCount - 1, True)
-                    DailyPull = True
                 Else
                     DailyPull = False
                     MessageBox.Show("This table has no 'sys_updated_on' field to use for the daily merge. A full pull will be required each time", "Missing Merge Field", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -193,6 +192,8 @@ Public Class SelectTable
                 CreateFullPullJob()
                 pgObjectBuild.Value += 1
 
+                pgObjectBuild.Visible = False
+                pgObjectBuild.Value = 0
 
                 lvObjectBuild.EnsureVisible(lvObjectBuild.Items.Count - 1)
                 lvObjectBuild.Update()
