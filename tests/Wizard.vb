@@ -11,12 +11,14 @@ Module Wizard
     ' The folder that a folder dialog is answered with.
     Friend FolderToPick As String
     Private WithEvents Watcher As New Timer With {.Interval = 50}
+    Private sampleCopy As String
 
     ' Points the SQL Server stand-in at a fresh copy of the sample in stubs/.
     Function UseSample() As String
         Dim data As String = Path.Combine(Path.GetTempPath(), "lorsadex-" & Guid.NewGuid().ToString("N"))
         FileIO.FileSystem.CopyDirectory(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/sample"), data)
         Environment.SetEnvironmentVariable("LORSADEX_SQL_DATA", data)
+        sampleCopy = data
         Answered.Clear()
         Watcher.Start()
         Return data
@@ -68,6 +70,8 @@ Module Wizard
             form.Close()
         Next
         Pump()
+        If sampleCopy IsNot Nothing Then Directory.Delete(sampleCopy, True)
+        sampleCopy = Nothing
     End Sub
 
     Private Sub Watcher_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Watcher.Tick
