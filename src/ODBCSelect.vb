@@ -58,6 +58,8 @@ Public Class ODBCSelect
             Else
                 MessageBox.Show(ex.ToString, "Linked Server Test", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+        Finally
+            If SQLConnection IsNot Nothing Then SQLConnection.Close()
         End Try
     End Sub
 

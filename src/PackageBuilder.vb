@@ -31,16 +31,15 @@ Public Class PackageBuilder
                 Dim strConnectionManagerPath As String = "/DTS:Executable/DTS:ConnectionManager/DTS:ObjectData/DTS:ConnectionManager/DTS:Property[2]"
                 Dim nodeList As XmlNodeList = writerXML.SelectNodes(strConnectionManagerPath, xmlnsManager)
 
-                ' Each match saves the file and shows a message, so an empty match list writes
-                ' nothing and shows nothing.
                 For Each node As XmlNode In nodeList
                     If node.LastChild.InnerText.Contains("Data Source") Then
                         node.LastChild.InnerText = strConnection
                     End If
-                    writerXML.Save(dbName + "\sn_bi_stage_pull_date_change.dtsx")
-                    MessageBox.Show("The package has now been created", "Success", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Next
-            Catch ex As XPathException
+                If nodeList.Count = 0 Then Throw New XmlException("The template has no connection manager for the package's connection.")
+                writerXML.Save(dbName + "\sn_bi_stage_pull_date_change.dtsx")
+                MessageBox.Show("The package has now been created", "Success", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Catch ex As Exception
                 MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
 

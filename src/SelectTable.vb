@@ -295,7 +295,7 @@ Public Class SelectTable
             sFieldcommand = Microsoft.VisualBasic.Left(sFieldcommand, Len(sFieldcommand) - 2)
 
             sSQLCommand = "CREATE VIEW [dbo].[vw_sn_bi_stage_" & QuoteIdentifierPart(lstTables.Text) & "] AS Select * from OpenQuery(" & LinkedServerName & _
-                                                             ", 'Select " & EscapeLiteral(sFieldcommand) & " FROM " & EscapeLiteral(lstTables.Text) & " where sys_updated_on >= ''2013-01-31 00:03:00 ''')"
+                                                             ", 'Select " & EscapeLiteral(sFieldcommand) & " FROM " & EscapeLiteral(lstTables.Text) & " where sys_updated_on >= {fn TIMESTAMPADD(SQL_TSI_DAY, -1, {fn CURDATE()})}')"
             dbCommand.CommandText = sSQLCommand
             dbConnection.Open()
             dbCommand.ExecuteNonQuery()
@@ -810,6 +810,7 @@ Public Class SelectTable
                 StartTime = LastHour & LastMin & lastSec
 
             Else
+                dbConnection.Close()
                 StartTime = "020300"
             End If
 

@@ -46,6 +46,7 @@ Public Class DataWarehouseTests
         Check(Answered.SequenceEqual({"Missing Merge Field"}), "no error shown; got " & String.Join(",", Answered))
         Dim kept = Function(folder As String) String.Join(",", Directory.GetFiles(Path.Combine(data, "SQLSERVER01", folder), "*.sql").Select(AddressOf Path.GetFileNameWithoutExtension).OrderBy(Function(name) name, StringComparer.Ordinal))
         Check(kept("ServiceNowDW") = "sn_bi_main_incident,sn_bi_main_u_rate_card,sn_bi_stage_incident,usp_sn_bi_daily_pull_merge_incident,usp_sn_bi_daily_pull_stage_incident,usp_sn_bi_full_pull_main_incident,usp_sn_bi_full_pull_main_u_rate_card,vw_sn_bi_full_incident,vw_sn_bi_full_u_rate_card,vw_sn_bi_stage_incident", "the views, tables and procedures; got " & kept("ServiceNowDW"))
+        Check(File.ReadAllText(Path.Combine(data, "SQLSERVER01", "ServiceNowDW", "vw_sn_bi_stage_incident.sql")).EndsWith(" where sys_updated_on >= {fn TIMESTAMPADD(SQL_TSI_DAY, -1, {fn CURDATE()})}')"), "the stage view pulls the changes since yesterday")
         Check(kept("msdb") = "jb_sn_bi_ServiceNowDW_daily_pull_and_merge_incident,jb_sn_bi_ServiceNowDW_full_pull_incident,jb_sn_bi_ServiceNowDW_full_pull_u_rate_card", "the jobs; got " & kept("msdb"))
     End Sub
 
