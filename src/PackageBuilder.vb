@@ -1,20 +1,19 @@
 Imports System.Xml
-Imports System.Xml.XPath
 
 Public Class PackageBuilder
 
     Private Sub btnCreate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCreate.Click
 
-        Dim dbName As String = ""
+        Dim packageFolder As String = ""
         ' Uses Windows authentication, so the package connects as whoever runs it.
-        Dim strConnection As String = "Data Source=" + CommonClass.ServerName + ";Initial Catalog=" + CommonClass.DataBaseName + ";Provider=SQLOLEDB.1;Integrated Security=SSPI;"
+        Dim strConnection As String = "Data Source=" + CommonClass.ServerName + ";Initial Catalog=" + CommonClass.DatabaseName + ";Provider=SQLOLEDB.1;Integrated Security=SSPI;"
 
         Dim FBD As New FolderBrowserDialog
         FBD.Description = "Select the folder to save the SSIS package"
         FBD.RootFolder = Environment.SpecialFolder.Personal
         Dim result As DialogResult = FBD.ShowDialog()
         If (result = Windows.Forms.DialogResult.OK) Then
-            dbName = FBD.SelectedPath
+            packageFolder = FBD.SelectedPath
 
             Dim pathToPackage As String = Application.StartupPath + "\sn_bi_stage_pull_date_change.dtsx"
             Dim writerXML As New XmlDocument
@@ -37,7 +36,7 @@ Public Class PackageBuilder
                     End If
                 Next
                 If nodeList.Count = 0 Then Throw New XmlException("The template has no connection manager for the package's connection.")
-                writerXML.Save(dbName + "\sn_bi_stage_pull_date_change.dtsx")
+                writerXML.Save(packageFolder + "\sn_bi_stage_pull_date_change.dtsx")
                 MessageBox.Show("The package has now been created", "Success", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
