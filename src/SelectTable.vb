@@ -1,8 +1,3 @@
-Imports System.Data
-
-Imports Microsoft.Win32
-
-
 Public Class SelectTable
     Private Sub SelectTable_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -87,7 +82,7 @@ Public Class SelectTable
 
             Dim dbCommand As New OleDb.OleDbCommand(sSQLCommand)
             dbCommand.CommandType = CommandType.Text
-            Dim dbConnection As System.Data.OleDb.OleDbConnection = New System.Data.OleDb.OleDbConnection(ConnectionString.ToString)
+            Dim dbConnection As System.Data.OleDb.OleDbConnection = New System.Data.OleDb.OleDbConnection(ConnectionString)
             dbCommand.Connection = dbConnection
             Dim da As New OleDb.OleDbDataAdapter(dbCommand)
             Dim ds As New DataSet
@@ -449,7 +444,6 @@ Public Class SelectTable
 
             Dim sFieldcommand As String = ""
             Dim FieldName As String
-            Dim FieldDataType As String
 
             For Each dataItem In lstFields.CheckedItems
                 If CType(dataItem, System.Data.DataRowView).Row.ItemArray(3) <> "sys_updated_on" Then
@@ -496,7 +490,6 @@ Public Class SelectTable
 
             Dim sFieldcommand As String = ""
             Dim FieldName As String
-            Dim FieldDataType As String
 
             For Each dataItem In lstFields.CheckedItems
                 If CType(dataItem, System.Data.DataRowView).Row.ItemArray(3) <> "sys_updated_on" Then
@@ -752,18 +745,17 @@ Public Class SelectTable
             Dim dbConnection As System.Data.OleDb.OleDbConnection = New System.Data.OleDb.OleDbConnection(ConnectionString)
             dbCommand.Connection = dbConnection
             dbConnection.Open()
-            Dim iMaxVarchar As String = CStr(dbCommand.ExecuteScalar)
+            Dim sMaxVarchar As String = CStr(dbCommand.ExecuteScalar)
             dbConnection.Close()
 
-            If Convert.ToInt32(iMaxVarchar) > 500 Then
-                iMaxVarchar = "MAX"
+            If Convert.ToInt32(sMaxVarchar) > 500 Then
+                sMaxVarchar = "MAX"
             End If
 
-            Return iMaxVarchar
+            Return sMaxVarchar
 
         Catch ex As Exception
-            Dim iMaxVarchar As String = "MAX"
-            Return iMaxVarchar
+            Return "MAX"
         End Try
     End Function
 
@@ -831,14 +823,13 @@ Public Class SelectTable
 
     Private Sub AddListItem(ByVal ObjectName As String, ByVal Success As Boolean)
         Try
-            Dim lviResult As New ListViewItem
             Dim iIndex As Integer = 0
             If Success Then
-                lviResult = lvObjectBuild.Items.Add(" " & lstTables.Text & " - " & ObjectName & " - success")
+                lvObjectBuild.Items.Add(" " & lstTables.Text & " - " & ObjectName & " - success")
                 iIndex = lvObjectBuild.Items.Count - 1
                 lvObjectBuild.Items(iIndex).ImageKey = "Done"
             Else
-                lviResult = lvObjectBuild.Items.Add(" " & lstTables.Text & " - " & ObjectName & " - fail")
+                lvObjectBuild.Items.Add(" " & lstTables.Text & " - " & ObjectName & " - fail")
                 iIndex = lvObjectBuild.Items.Count - 1
                 lvObjectBuild.Items(iIndex).ImageKey = "Fail"
             End If
