@@ -15,7 +15,7 @@ Public Class ODBCSelect
         'Display the database selection form
         Dim strSQL As String
         Dim LinkedServerTest As OleDb.OleDbCommand
-        Dim SQLConnection As OleDb.OleDbConnection
+        Dim SQLConnection As OleDb.OleDbConnection = Nothing
 
         'Assign any text box values to common class variables
         LinkedServerName = txtLinkedServerName.Text
